@@ -133,14 +133,13 @@ Public Class FrmMainTests
         Using f As frmMain = ShowMain()
             DrawLine(f, New Point(5, 5), New Point(50, 40))
             Dim before As ArrayList = LinesOf(f)
-            For Each root As Object In {New Hashtable(), New Point(1, 2)}
+            For Each c As (root As Object, thrown As Type) In New (Object, Type)() {(New Hashtable(), GetType(SerializationException)), (New Point(1, 2), GetType(InvalidCastException))}
                 ' A failed open leaves its stream open, so each root gets a file of its own.
                 Dim file As String = TempVbd()
                 Using fs As FileStream = IO.File.Create(file)
-                    Call New BinaryFormatter().Serialize(fs, root)
+                    Call New BinaryFormatter().Serialize(fs, c.root)
                 End Using
-                Dim ex As Exception = Record.Exception(Sub() OpenFile(f, file))
-                Assert.IsType(If(TypeOf root Is Hashtable, GetType(SerializationException), GetType(InvalidCastException)), ex)
+                Assert.IsType(c.thrown, Record.Exception(Sub() OpenFile(f, file)))
                 Assert.Same(before, LinesOf(f))
                 Assert.Single(before)
                 IO.File.Delete(file)
