@@ -31,6 +31,7 @@ Public Class LineCls
         Dim p As Pen = New Pen(col, 1)
 
         g.DrawLine(p, p1, p2)
+        p.Dispose()
 
     End Sub
 

@@ -94,13 +94,16 @@ Public Class frmMain
             CurFileName = openFileDlg.FileName
 
             Dim fs As FileStream = File.Open(CurFileName, FileMode.Open)
-            Dim f As BinaryFormatter = New BinaryFormatter()
-            f.Binder = New LineFileBinder()
-            Dim o As Object = f.Deserialize(fs)
-            ' This replaces the whole drawing, and a file whose root object is not an ArrayList
-            ' fails this cast.
-            Lines = CType(o, ArrayList)
-            fs.Close()
+            Try
+                Dim f As BinaryFormatter = New BinaryFormatter()
+                f.Binder = New LineFileBinder()
+                Dim o As Object = f.Deserialize(fs)
+                ' This replaces the whole drawing, and a file whose root object is not an ArrayList
+                ' fails this cast.
+                Lines = CType(o, ArrayList)
+            Finally
+                fs.Close()
+            End Try
             fs = Nothing
 
             Me.Text = "LinesVB - " + CurFileName
@@ -181,12 +184,13 @@ Public Class frmMain
 
         Dim _endPoint As Point = New Point(e.X, e.Y)
 
-        Dim g As Graphics = panel1.CreateGraphics()
-        ' The previous rubber-band line is erased in the background color before RubberPoint
-        ' moves; swapping these steps would leave trails.
-        g.DrawLine(New Pen(panel1.BackColor, 1), StartPoint, RubberPoint)
-        RubberPoint = _endPoint
-        g.DrawLine(New Pen(Color.White, 1), StartPoint, RubberPoint)
+        Using g As Graphics = panel1.CreateGraphics(), erasePen As Pen = New Pen(panel1.BackColor, 1), rubberPen As Pen = New Pen(Color.White, 1)
+            ' The previous rubber-band line is erased in the background color before RubberPoint
+            ' moves; swapping these steps would leave trails.
+            g.DrawLine(erasePen, StartPoint, RubberPoint)
+            RubberPoint = _endPoint
+            g.DrawLine(rubberPen, StartPoint, RubberPoint)
+        End Using
 
     End Sub
 

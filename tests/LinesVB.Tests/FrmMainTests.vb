@@ -134,12 +134,14 @@ Public Class FrmMainTests
             DrawLine(f, New Point(5, 5), New Point(50, 40))
             Dim before As ArrayList = LinesOf(f)
             For Each c As (root As Object, thrown As Type) In New (Object, Type)() {(New Hashtable(), GetType(SerializationException)), (New Point(1, 2), GetType(InvalidCastException))}
-                ' A failed open leaves its stream open, so each root gets a file of its own.
                 Dim file As String = TempVbd()
                 Using fs As FileStream = IO.File.Create(file)
                     Call New BinaryFormatter().Serialize(fs, c.root)
                 End Using
-                Assert.IsType(c.thrown, Record.Exception(Sub() OpenFile(f, file)))
+                ' A failed open closes the file, so opening it again fails the same way.
+                For i As Integer = 1 To 2
+                    Assert.IsType(c.thrown, Record.Exception(Sub() OpenFile(f, file)))
+                Next
                 Assert.Same(before, LinesOf(f))
                 Assert.Single(before)
                 IO.File.Delete(file)
