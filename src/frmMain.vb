@@ -153,8 +153,7 @@ Public Class frmMain
         ' The checked color item is read again so the stored line gets the current color. A click
         ' without a drag stores a zero-length line.
         changePen()
-        Dim pt As Point = New Point(e.X, e.Y)
-        Dim endPoint As Point = pt
+        Dim endPoint As Point = New Point(e.X, e.Y)
         Dim l As LineCls = New LineCls(curCol, StartPoint, endPoint)
         Lines.Add(l)
         ' Repainting from Lines also wipes the white rubber-band line, which was never stored.
@@ -206,12 +205,10 @@ Public Class frmMain
     End Sub
 
     Private Sub changePen()
-        Dim tf As Boolean = True
-
         curCol = Color.Blue
         ' Later tests win, so if several items were checked, green would take priority over red.
-        If mnuColorRed.Checked = tf Then curCol = Color.Red
-        If mnuColorGreen.Checked = tf Then curCol = Color.Green
+        If mnuColorRed.Checked Then curCol = Color.Red
+        If mnuColorGreen.Checked Then curCol = Color.Green
         statusBar1.Text = curCol.ToString()
     End Sub
 
