@@ -181,13 +181,13 @@ Public Class frmMain
             Exit Sub
         End If
 
-        Dim _endPoint As Point = New Point(e.X, e.Y)
+        Dim endPoint As Point = New Point(e.X, e.Y)
 
         Using g As Graphics = panel1.CreateGraphics(), erasePen As Pen = New Pen(panel1.BackColor, 1), rubberPen As Pen = New Pen(Color.White, 1)
             ' The previous rubber-band line is erased in the background color before RubberPoint
             ' moves; swapping these steps would leave trails.
             g.DrawLine(erasePen, StartPoint, RubberPoint)
-            RubberPoint = _endPoint
+            RubberPoint = endPoint
             g.DrawLine(rubberPen, StartPoint, RubberPoint)
         End Using
 
